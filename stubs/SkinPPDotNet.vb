@@ -19,7 +19,7 @@ Namespace Global.SKINPPDOTNETLib
             Dim left As Integer = 0
             For Each line As String In skin
                 Dim fields As String() = line.Split(New Char() {" "c}, 3)
-                If line.StartsWith(";") OrElse fields.Length < 2 OrElse fields(0) <> resID.ToString() Then Continue For
+                If line.StartsWith(";") OrElse fields(0) <> resID.ToString() Then Continue For
                 Dim id As Integer = Integer.Parse(fields(1))
                 Dim button As New Button With {.Text = If(fields.Length > 2, fields(2), fields(1)), .Left = left}
                 left += button.Width
@@ -28,6 +28,7 @@ Namespace Global.SKINPPDOTNETLib
             Next
         End Sub
 
+        ' The message goes through the form's own WndProc, which is protected, so on to its DefWndProc.
         Private Shared Sub Click(ByVal form As Control, ByVal id As Integer)
             Dim m As Message = Message.Create(form.Handle, &H724, IntPtr.Zero, New IntPtr(id))
             GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, New Object() {m})
