@@ -44,6 +44,7 @@ Partial Public Class Form1
                         ' This must be set before ShowDialog, because Information_Load calls it.
                         fForm.SkinPPObj = Me.SkinPPObj
                         fForm.ShowDialog()
+                        fForm.Dispose()
                     Case 502
                         ' 2 is SW_SHOWMINIMIZED.
                         ShowWindow(Me.Handle, 2)

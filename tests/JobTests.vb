@@ -57,9 +57,13 @@ Public Class JobTests
 
     <Fact>
     Public Sub InformationOpensWithForm1sSkinAndClosesOn601()
+        Dim shown As Information = Nothing
         Run(Function() Click(Of Form1)("Information"),
-            Function() Open(Of Information)().SkinPPObj Is Open(Of Form1)().SkinPPObj AndAlso Click(Of Information)("Close"),
-            Function() Not Application.OpenForms.OfType(Of Information)().Any() AndAlso Click(Of Form1)("Close"))
+            Function()
+                shown = Open(Of Information)()
+                Return shown.SkinPPObj Is Open(Of Form1)().SkinPPObj AndAlso Click(Of Information)("Close")
+            End Function,
+            Function() shown.IsDisposed AndAlso Click(Of Form1)("Close"))
     End Sub
 
     ' Mono's Form.WindowState misses a modal form's iconic state: xprop reads the window manager's.
