@@ -61,7 +61,8 @@ Public Class JobTests
         Run(Function() Click(Of Form1)("Information"),
             Function()
                 shown = Open(Of Information)()
-                Return shown.SkinPPObj Is Open(Of Form1)().SkinPPObj AndAlso Click(Of Information)("Close")
+                ' Mono's Close does nothing while another modal form, here Form1, is the active one.
+                Return Form.ActiveForm Is shown AndAlso shown.SkinPPObj Is Open(Of Form1)().SkinPPObj AndAlso Click(Of Information)("Close")
             End Function,
             Function() shown.IsDisposed AndAlso Click(Of Form1)("Close"))
     End Sub
